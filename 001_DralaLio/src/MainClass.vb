@@ -20,7 +20,7 @@ Public Class MainClass
             Message.To.Add("xxx@vendor.example")
             Message.From = New MailAddress("xxx@gmail.com")
             Message.Body = Body
-            Dim MailClient As New SmtpClient("smtp.gmail.com")
+            Dim MailClient As New SmtpClient(If(Environment.GetEnvironmentVariable("SMTP_HOST"), "smtp.gmail.com"))
             MailClient.EnableSsl = True
             MailClient.Credentials = New System.Net.NetworkCredential("xxx@gmail.com", "Your Password")
             MailClient.Port = 587
