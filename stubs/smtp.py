@@ -1,5 +1,5 @@
-# Stand-in for the SMTP server. smtp.py USER PASSWORD [COMMAND TO RUN WITH IT]
-import ssl, subprocess, sys
+# Stand-in for the SMTP server. smtp.py USER [COMMAND]
+import os, ssl, subprocess, sys
 from aiosmtpd.controller import Controller
 from aiosmtpd.smtp import AuthResult
 
@@ -15,7 +15,7 @@ class Handler:
         return "250 OK"
 
 def login(server, session, envelope, mechanism, data):
-    return AuthResult(success=[data.login, data.password] == [a.encode() for a in sys.argv[1:3]])
+    return AuthResult(success=[data.login, data.password] == [sys.argv[1].encode(), os.environb[b"SMTP_PASSWORD"]], handled=False)
 
 Controller(Handler(), hostname="127.0.0.1", port=587, tls_context=ctx, authenticator=login).start()
-sys.exit(subprocess.run(sys.argv[3:] or ["sleep", "infinity"]).returncode)
+sys.exit(subprocess.run(sys.argv[2:] or ["sleep", "infinity"]).returncode)

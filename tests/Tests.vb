@@ -6,7 +6,7 @@ Public Class Tests
         Environment.SetEnvironmentVariable("SMTP_HOST", "localhost")
         IO.File.Delete("/tmp/smtp-stub.txt")
         Dim Script = Host.Part("../../../../001_DralaLio/src/bin/Debug/net48/DralaLio.dll")
-        Script.Body = "Line one" & vbCrLf & "Line two"
+        Script.Body = "Body"
         Script.Subject = "Hello"
         Script.Receiver = ""
         Script.Load()

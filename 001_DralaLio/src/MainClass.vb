@@ -12,7 +12,7 @@ Public Class MainClass
 
     Public Sub Load()
         Try
-            Dim Message As New MailMessage
+            Using Message As New MailMessage
             Message.Subject = Subject
             ' An empty or malformed Receiver makes Add throw, which the Catch below records in
             ' Result.
@@ -20,12 +20,14 @@ Public Class MainClass
             Message.To.Add("xxx@vendor.example")
             Message.From = New MailAddress("xxx@gmail.com")
             Message.Body = Body
-            Dim MailClient As New SmtpClient(If(Environment.GetEnvironmentVariable("SMTP_HOST"), "smtp.gmail.com"))
+            Using MailClient As New SmtpClient(If(Environment.GetEnvironmentVariable("SMTP_HOST"), "smtp.gmail.com"))
             MailClient.EnableSsl = True
-            MailClient.Credentials = New System.Net.NetworkCredential("xxx@gmail.com", "Your Password")
+            MailClient.Credentials = New System.Net.NetworkCredential("xxx@gmail.com", Environment.GetEnvironmentVariable("SMTP_PASSWORD"))
             MailClient.Port = 587
             MailClient.Send(Message)
             Result = "Email sent successfully!"
+            End Using
+            End Using
         Catch ex As Exception
             ' ToString keeps the exception type, message and stack trace.
             Result = ex.ToString

@@ -25,7 +25,6 @@ Public Module Host
         Script.ObjectNameOfActiveScreen = New ArrayList(Names)
         Script.ObjectOfActiveScreen = New ArrayList(Form.Controls)
         Script.Load()
-        If Script.Result IsNot Nothing Then Console.WriteLine(Script.Result)
         Return Form
     End Function
 
